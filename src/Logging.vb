@@ -180,7 +180,6 @@ Public Class Logging
     Public Function GetErrMsg(ByVal ex As Exception) As String
         ' ProcessError must run first, because errorMsgArray is Nothing until it is created there.
         Dim strErrMsg As New StringBuilder
-        Dim sbPlacer As New StringBuilder
         strErrMsg.Append(ex.Message)
         ' The outer message is added before recursing, so the list runs from outermost to
         ' innermost.
